@@ -176,6 +176,8 @@ Partial Public Class mFrmH0711HT
 
     '画面定義XMLファイルを読み込み
     subXml_画面定義_Read()
+    ' 画面定義が読めずに閉じたときは、FormClosed が共有オブジェクトを Nothing にしている
+    If IsDisposed Then Exit Sub
 
     ' The slot is cleared first so that only the company key is set for the lookup.
     gobjSystm.subシステム_Clear_All()

@@ -32,6 +32,8 @@ Partial Public Class mFrmH0711HT
     Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
 
     Private Sub FrmH0711HT_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        ' Load で閉じたフォームは表示しない
+        If IsDisposed Then Exit Sub
         With gFrmプリント範囲
             AddHandler .Frmプリント範囲_ShownGo, AddressOf gFrmプリント範囲_ShownGo
             AddHandler .Frmプリント範囲_Disp_New_Go, AddressOf gFrmプリント範囲_Disp_New_Go

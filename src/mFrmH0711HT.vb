@@ -43,17 +43,17 @@ Partial Public Class mFrmH0711HT
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lblKara As System.Windows.Forms.Label
     Friend WithEvents lblTenpoFrom As System.Windows.Forms.Label
-    Friend WithEvents txtTenpoTo As WelvolorTextBox.WelvolorTextBox
-    Friend WithEvents txtTenpoFrom As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtTenpoTo As NnsTextBox.NnsTextBox
+    Friend WithEvents txtTenpoFrom As NnsTextBox.NnsTextBox
     Friend WithEvents lblTenpoTo As System.Windows.Forms.Label
-    Friend WithEvents txtDate As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtDate As NnsTextBox.NnsTextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents dgvTenpo As System.Windows.Forms.DataGridView
-    Friend WithEvents WelvolorTextBox1 As WelvolorTextBox.WelvolorTextBox
-    Friend WithEvents WelvolorTextBox2 As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents WelvolorTextBox1 As NnsTextBox.NnsTextBox
+    Friend WithEvents WelvolorTextBox2 As NnsTextBox.NnsTextBox
     Friend WithEvents dgvBumon As System.Windows.Forms.DataGridView
-    Friend WithEvents txtA As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtA As NnsTextBox.NnsTextBox
     Friend WithEvents TenpoCD As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TenpoNM As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TenpoDate As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -103,7 +103,7 @@ Partial Public Class mFrmH0711HT
 
     Public mXml画面定義 As XmlData       'XMLデータ格納クラス
 
-    Private mTxtBox As WelvolorTextBox.WelvolorTextBox
+    Private mTxtBox As NnsTextBox.NnsTextBox
     Private mintTag As Integer
 
     '********************************------*********************************
