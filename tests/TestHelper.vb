@@ -137,7 +137,7 @@ Public MustInherit Class clsTestBase
     End Sub
 
     Protected Function fncセル(ByVal dgv As DataGridView, ByVal strCol As String) As List(Of String)
-        Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(strCol).Value)).ToList()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(strCol).Value) & "").ToList()
     End Function
 #End Region
 
