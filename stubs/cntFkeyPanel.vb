@@ -92,13 +92,15 @@ Namespace cntFkeyPanel
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
             MyBase.OnLayout(e)
             If mlblKey(24) Is Nothing Then Exit Sub
+            ' 親の自動スケールで下端がフォームからはみ出すときは、見える高さに収める
+            Dim intHeight As Integer = If(Parent Is Nothing, Height, Math.Min(Height, Parent.ClientSize.Height - Top))
             Dim intW As Integer = Width \ 12
-            Dim intH As Integer = (Height - 24) \ 2
+            Dim intH As Integer = (intHeight - 24) \ 2
             For intI As Integer = 1 To 24
                 mlblKey(intI).SetBounds(((intI - 1) Mod 12) * intW, ((intI - 1) \ 12) * intH, intW - 2, intH - 2)
             Next
-            mlblMsg.SetBounds(0, Height - 22, Width * 3 \ 4, 20)
-            mpgbBar.SetBounds(Width * 3 \ 4 + 4, Height - 22, Width \ 4 - 8, 20)
+            mlblMsg.SetBounds(0, intHeight - 22, Width * 3 \ 4, 20)
+            mpgbBar.SetBounds(Width * 3 \ 4 + 4, intHeight - 22, Width \ 4 - 8, 20)
         End Sub
 
     End Class
