@@ -35,6 +35,7 @@ Namespace Frm集計明細
 
         Private Const C_合計 As Integer = 41
         Private Const C_前日まで As Integer = 32
+        Private Shared ReadOnly mstr集計列() As String = {"KOSU", "DKEI", "DKEI_S", "UKEI", "UKEI_S", "URKEI", "UNEBIK"}
 
         Public gcnnMate As OracleConnection
         Public gobjCommDB As clsCommDB.mclsCommDB
@@ -102,7 +103,7 @@ Namespace Frm集計明細
                 cmd.Parameters.Add(":W" & intI, gPara取得(intI).intTotal41)
             Next
             Dim strSum As String = ""
-            For Each strCol As String In {"KOSU", "DKEI", "DKEI_S", "UKEI", "UKEI_S", "URKEI", "UNEBIK"}
+            For Each strCol As String In mstr集計列
                 strSum &= ", SUM(M." & strCol & " * CASE M.KOMOKU" & strCase & " END) AS TOT1_" & strCol
             Next
             cmd.CommandText = "SELECT M.TENPO AS GTENPO, M.BUMON AS GBUMON, M.JAN AS GSYOHN" & strSum &
@@ -123,7 +124,7 @@ Namespace Frm集計明細
             gudtOutTable_1.Columns.Add("GTENPO", GetType(Integer))
             gudtOutTable_1.Columns.Add("GBUMON", GetType(Integer))
             gudtOutTable_1.Columns.Add("GSYOHN", GetType(Long))
-            For Each strCol As String In {"KOSU", "DKEI", "DKEI_S", "UKEI", "UKEI_S", "URKEI", "UNEBIK"}
+            For Each strCol As String In mstr集計列
                 gudtOutTable_1.Columns.Add("TOT1_" & strCol, GetType(Decimal))
             Next
             If strIn = "" Then Exit Sub

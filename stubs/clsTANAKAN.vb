@@ -34,8 +34,7 @@ Namespace clsTANAKAN
         End Function
 
         Private Function fnc命令(ByVal strSQL As String) As OracleCommand
-            Dim cmd As New OracleCommand(strSQL, mcnnMate)
-            cmd.Transaction = mtrnOracle
+            Dim cmd As OracleCommand = fnc更新命令(strSQL, mcnnMate, mtrnOracle)
             cmd.Parameters.Add(":KAISYA", mintKAISYA)
             cmd.Parameters.Add(":TENPO", mintTENPO)
             cmd.Parameters.Add(":TNMTNO", mintTNMTNO)

@@ -36,9 +36,8 @@ Namespace clsTENPO
 
         ''' <summary>mintCD の店舗に棚卸日を入れ、intFlag 1 なら前回の棚卸日 (intZaiDate) を残す。</summary>
         Public Function Fnc棚卸更新終了設定(ByVal intFlag As Integer, ByVal intTanaDate As Integer, ByVal intZaiDate As Integer) As Boolean
-            Dim cmd As New OracleCommand("UPDATE TENPO SET TANA_DATE = :TANA" & If(intFlag = 1, ", ZAI_DATE = :ZAI", "") &
-                                         " WHERE KAISYA = :KAISYA AND TENPOCD = :CD", mcnnMate)
-            cmd.Transaction = mtrnOracle
+            Dim cmd As OracleCommand = fnc更新命令("UPDATE TENPO SET TANA_DATE = :TANA" & If(intFlag = 1, ", ZAI_DATE = :ZAI", "") &
+                                               " WHERE KAISYA = :KAISYA AND TENPOCD = :CD", mcnnMate, mtrnOracle)
             cmd.Parameters.Add(":TANA", intTanaDate)
             cmd.Parameters.Add(":ZAI", intZaiDate)
             cmd.Parameters.Add(":KAISYA", mintKAISYA)

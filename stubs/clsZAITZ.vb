@@ -59,7 +59,7 @@ Namespace clsZAITZ
 
         ''' <summary>会社・店舗・日付・部門 (mintZ*) の在庫管理を消す。</summary>
         Public Function Fnc在庫ＴＲ_Data_ClearB() As Boolean
-            Dim cmd As OracleCommand = fnc命令("DELETE FROM ZAITZ WHERE ZKAISYA = :KAISYA AND ZTENPO = :TENPO AND ZSDATE = :SDATE AND ZBUMON = :BUMON")
+            Dim cmd As OracleCommand = fnc更新命令("DELETE FROM ZAITZ WHERE ZKAISYA = :KAISYA AND ZTENPO = :TENPO AND ZSDATE = :SDATE AND ZBUMON = :BUMON", mcnnMate, mtrnOracle)
             cmd.Parameters.Add(":KAISYA", mintZKAISYA)
             cmd.Parameters.Add(":TENPO", mintZTENPO)
             cmd.Parameters.Add(":SDATE", mintZSDATE)
@@ -83,10 +83,10 @@ Namespace clsZAITZ
         ''' <summary>在庫管理の各件を端末とプログラムIDを付けて書く。</summary>
         Public Function Fnc在庫ＴＲ_Data_SetFromSyohn(ByVal lstZaitz As List(Of Zaitz), ByVal intTNMTNO As Integer, ByVal strPGMID As String) As Boolean
             For Each udtZaitz As Zaitz In lstZaitz
-                Dim cmd As OracleCommand = fnc命令("INSERT INTO ZAITZ (ZKAISYA, ZSDATE, ZTENPO, ZBUMON, ZJAN, ZMKUBN," &
+                Dim cmd As OracleCommand = fnc更新命令("INSERT INTO ZAITZ (ZKAISYA, ZSDATE, ZTENPO, ZBUMON, ZJAN, ZMKUBN," &
                     " ZTAKOSU, ZTADKEI, ZTADKEIS, ZTAUKEI, ZTAUKEIS, ZTYKOSU, ZTYDKEI, ZTYDKEIS, ZTYUKEI, ZTYUKEIS, TNMTNO, PGMID)" &
                     " VALUES (:KAISYA, :SDATE, :TENPO, :BUMON, :JAN, :MKUBN, :TAKOSU, :TADKEI, :TADKEIS, :TAUKEI, :TAUKEIS," &
-                    " :TYKOSU, :TYDKEI, :TYDKEIS, :TYUKEI, :TYUKEIS, :TNMTNO, :PGMID)")
+                    " :TYKOSU, :TYDKEI, :TYDKEIS, :TYUKEI, :TYUKEIS, :TNMTNO, :PGMID)", mcnnMate, mtrnOracle)
                 With udtZaitz
                     cmd.Parameters.Add(":KAISYA", .mintZKAISYA)
                     cmd.Parameters.Add(":SDATE", .mintZSDATE)
@@ -112,14 +112,8 @@ Namespace clsZAITZ
             Return True
         End Function
 
-        Private Function fnc命令(ByVal strSQL As String) As OracleCommand
-            Dim cmd As New OracleCommand(strSQL, mcnnMate)
-            cmd.Transaction = mtrnOracle
-            Return cmd
-        End Function
-
         Private Function fnc履歴命令(ByVal strSQL As String) As OracleCommand
-            Dim cmd As OracleCommand = fnc命令(strSQL)
+            Dim cmd As OracleCommand = fnc更新命令(strSQL, mcnnMate, mtrnOracle)
             cmd.Parameters.Add(":KAISYA", mintTKAISYA)
             cmd.Parameters.Add(":CD", mintTCD)
             cmd.Parameters.Add(":TANDATE", mintTTAN_DATE)
