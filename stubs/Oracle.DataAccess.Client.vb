@@ -88,11 +88,6 @@ Namespace Oracle.DataAccess.Client
             mcnn.mtrnOpen = Nothing
         End Sub
 
-        Public Sub Rollback()
-            mtrnSqlite.Rollback()
-            mcnn.mtrnOpen = Nothing
-        End Sub
-
     End Class
 
     Public Class OracleCommand
