@@ -593,6 +593,11 @@ Jump_End:
             CntFP.mcntFPintPbar(1) = 4
             CntFP.cntsubFP_Disp(6)
             If blnRtn = True Then
+                ' The previous records are deleted under the same transaction as the stock records,
+                ' count history and store update, so a run that stops does not lose them.
+                ' Commit happens only when every step returned True; otherwise the transaction is
+                ' disposed, which rolls it back.
+                mtrnOracle = mcnnMate.BeginTransaction
                 gobjCommDB.psbログ出力(gstrPGMID & ",在庫＆棚卸履歴　削除中")
                 blnRtn = Fnc前回棚卸削除()
                 CntFP.mcntFPintPbar(1) = 5
@@ -613,10 +618,6 @@ Jump_End:
                             blnRtn = Fnc原価率処理_Main()
                             CntFP.mcntFPintPbar(1) = 8
                             CntFP.cntsubFP_Disp(6)
-                            ' The transaction starts only after the earlier steps, so only the
-                            ' stock records, count history and store update run under mtrnOracle.
-                            ' Commit happens only when every step returned True.
-                            mtrnOracle = mcnnMate.BeginTransaction
                             If blnRtn = True Then
                                 gobjCommDB.psbログ出力(gstrPGMID & ",在庫ＴＲ作成中")
                                 blnRtn = Fnc在庫ＴＲ作成処理()
@@ -660,6 +661,7 @@ Jump_End:
                 Call sub店舗設定()
 
             Else
+                mtrnOracle.Dispose()
                 mstrMsg = "棚卸更新処理は異常終了しました。"
                 mRtn = MessageBox.Show(mstrMsg, "警告", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If

@@ -88,6 +88,12 @@ Namespace Oracle.DataAccess.Client
             mcnn.mtrnOpen = Nothing
         End Sub
 
+        ''' <summary>確定していなければロールバックする (ODP.NET と同じ)。</summary>
+        Public Sub Dispose()
+            mtrnSqlite.Dispose()
+            If mcnn.mtrnOpen Is Me Then mcnn.mtrnOpen = Nothing
+        End Sub
+
     End Class
 
     Public Class OracleCommand

@@ -70,12 +70,25 @@ Public Class 棚卸実行Test
     End Sub
 
     <Fact>
-    Public Sub 集計明細の中止は異常終了で在庫を書かない()
+    Public Sub 集計明細の中止は異常終了で在庫を書かず_同じ日の前回の在庫を残す()
         subメイン画面()
+        subIns("ZAITZ", 1, 20261120, 1, 10, 4901, 0, 5, 0, 0, 0, 0, 5, 0, 0, 0, 0, 1, "H0711HT")
         Assert.Equal({"棚卸更新処理を実行してもよいですか。？", "棚卸更新処理は異常終了しました。"},
                      fnc応答(Sub() subキー(frm, Keys.F12), "MSG:Yes", "集計:F12", "集計:F1", "MSG:OK"))
-        Assert.Equal({"1|40|4904|7|0|0|7|0|0|0|0"}, fnc行(C_在庫))
+        Assert.Equal({"1|10|4901|5|0|0|5|0|0|0|0", "1|40|4904|7|0|0|7|0|0|0|0"}, fnc行(C_在庫))
         Assert.Equal({"20260520", "20260520"}, fnc行("SELECT TANA_DATE FROM TENPO WHERE TENPOCD < 3"))
+    End Sub
+
+    <Fact>
+    Public Sub 店舗の更新に失敗した実行は書きかけを戻し_次の実行は書く()
+        subメイン画面()
+        ' 別の端末が店舗 2 を消したため、店舗の棚卸日の更新が失敗する
+        subSQL("DELETE FROM TENPO WHERE TENPOCD = 2")
+        Assert.Equal("棚卸更新処理は異常終了しました。", fnc実行().Last())
+        Assert.Equal({"1|40|4904|7|0|0|7|0|0|0|0"}, fnc行(C_在庫))
+        subIns("TENPO", 1, 2, "駅前店", 20260520, 20261120, 0)
+        Assert.Equal("棚卸更新処理は正常終了しました。", fnc実行().Last())
+        Assert.Equal({"20261120", "20261120"}, fnc行("SELECT TANA_DATE FROM TENPO WHERE TENPOCD < 3"))
     End Sub
 
 End Class
