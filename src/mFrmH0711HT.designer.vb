@@ -431,7 +431,7 @@ Partial Class mFrmH0711HT
         Me.dgvBumon.RowTemplate.Height = 21
         Me.dgvBumon.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgvBumon.Size = New System.Drawing.Size(504, 402)
-        Me.dgvBumon.TabIndex = C_担当者
+        Me.dgvBumon.TabIndex = 11
         '
         'BUMONCD
         '

@@ -579,8 +579,8 @@ Partial Public Class mFrmH0711HT
             .gPara明細(1).blnGetFlag = True     '   店
             .gPara明細(2).blnGetFlag = True     '   部門
             .gPara明細(3).blnGetFlag = True     '   JＡＮコード
-            .gPara明細(C_レポート).blnGetFlag = True '    過去レポートNO
-            .gPara明細(C_レジ).blnGetFlag = True '    文字項目:レジNO
+            .gPara明細(14).blnGetFlag = True '    過去レポートNO
+            .gPara明細(15).blnGetFlag = True '    文字項目:レジNO
             .ShowDialog()
 
             If Not .gblnCancel Then

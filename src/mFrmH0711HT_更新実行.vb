@@ -230,8 +230,8 @@ Jump_Next:
             .gPara明細(1).blnGetFlag = True
             .gPara明細(2).blnGetFlag = True
             .gPara明細(3).blnGetFlag = True
-            .gPara明細(C_レポート).blnGetFlag = True
-            .gPara明細(C_レジ).blnGetFlag = True
+            .gPara明細(14).blnGetFlag = True
+            .gPara明細(15).blnGetFlag = True
 
             .ShowDialog()
 
@@ -408,8 +408,8 @@ Jump_Next:
 
             .gPara取得(41).blnGetFlag = True
 
-            .gPara取得(C_担当者).blnGetFlag = True
-            .gPara取得(C_担当者).intTotal41 = 1
+            .gPara取得(11).blnGetFlag = True
+            .gPara取得(11).intTotal41 = 1
 
             .gPara取得(12).blnGetFlag = True
             .gPara取得(12).intTotal41 = 1
@@ -418,10 +418,10 @@ Jump_Next:
             .gPara明細(1).blnGetFlag = True
             .gPara明細(2).blnGetFlag = True
             .gPara明細(3).blnGetFlag = True
-            .gPara明細(C_レポート).blnGetFlag = True
-            .gPara明細(C_レジ).blnGetFlag = True
+            .gPara明細(14).blnGetFlag = True
+            .gPara明細(15).blnGetFlag = True
             .gPara明細(4).blnGetFlag = True
-            .gPara明細(C_担当者).blnGetFlag = True
+            .gPara明細(11).blnGetFlag = True
 
             .ShowDialog()
 
@@ -561,7 +561,7 @@ Jump_End:
             Me.Enabled = False
             ' The progress maximum is 11, the same value written as the last step after the store
             ' update.
-            CntFP.mcntFPintPbar(0) = C_担当者
+            CntFP.mcntFPintPbar(0) = 11
             CntFP.mcntFPintPbar(1) = 1
             CntFP.cntsubFP_Disp(6)
             With gobjCommDB
@@ -634,7 +634,7 @@ Jump_End:
                                         ' commits together with the stock and history writes.
                                         gobjTenpo.mtrnOracle = mtrnOracle
                                         blnRtn = FncTenpo_更新終了_set()
-                                        CntFP.mcntFPintPbar(1) = C_担当者
+                                        CntFP.mcntFPintPbar(1) = 11
                                         CntFP.cntsubFP_Disp(6)
                                     End If
                                 End If

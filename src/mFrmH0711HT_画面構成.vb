@@ -77,7 +77,7 @@ Partial Public Class mFrmH0711HT
                 ' mXml画面定義 starts as Nothing, so it must be loaded before this form is shown or
                 ' this line throws. A blank printer name leaves header slot 11 as it was.
                 If Len(Trim(mXml画面定義.Xmlプリンター)) > 0 Then
-                    .mcntHP_NAME(C_担当者) = mXml画面定義.Xmlプリンター
+                    .mcntHP_NAME(11) = mXml画面定義.Xmlプリンター
                 End If
                 .mcntHP_Disp()
             End With
@@ -149,7 +149,7 @@ Partial Public Class mFrmH0711HT
             For I1 = 1 To 24
                 .Fkey(I1) = .CntFP.mcntFPintF_FUNC(I1)
             Next
-            .CntFP.cntsubFP_Disp((1))
+            .CntFP.cntsubFP_Disp(1)
 
             .mblnChk_Cancel = False
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
@@ -157,10 +157,10 @@ Partial Public Class mFrmH0711HT
 
             ' Makes sure F1, F3, F12, F13 and the setting key are enabled before the flags are
             ' pushed to the dialog's panel.
-            .Fkey(1) = True
-            .Fkey(3) = True
-            .Fkey(12) = True
-            .Fkey(13) = True
+            .Fkey(C_F終了) = True
+            .Fkey(C_F中止) = True
+            .Fkey(C_F実行) = True
+            .Fkey(C_F担当) = True
             .Fkey(C_F設定) = True
             .subFkey_Function()
 
@@ -233,14 +233,14 @@ Partial Public Class mFrmH0711HT
                 Fkey(I1) = CntFP.mcntFPintF_FUNC(I1)
             Next
 
-            Call CntFP.cntsubFP_Disp((1))
+            Call CntFP.cntsubFP_Disp(1)
 
-            NnsTextBox2.Text = "棚卸更新対象" & Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "") & "設定"
+            NnsTextBox2.Text = "棚卸更新対象" & Replace(Replace(gudt項目Data(C_部門).mstrName, "*", ""), ":", "") & "設定"
 
             ' The item-6 name loses every "*" and ":" first, so "部門*:" gives the text "棚卸更新対象部門設定"
             ' and the headers "部門*" and "部門名称*".
-            BUMONCD.HeaderText = Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "") & "*"
-            BUMONNM.HeaderText = Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "") & "名称*"
+            BUMONCD.HeaderText = Replace(Replace(gudt項目Data(C_部門).mstrName, "*", ""), ":", "") & "*"
+            BUMONNM.HeaderText = Replace(Replace(gudt項目Data(C_部門).mstrName, "*", ""), ":", "") & "名称*"
 
             '全てのコントロールが表示終了した後に表示。
             Me.Visible = False
@@ -258,7 +258,7 @@ Partial Public Class mFrmH0711HT
             ' Fkey is the source here: a change to Fkey reaches the panel only when this runs.
             CntFP.mcntFPintF_FUNC(Intidx) = Fkey(Intidx)
         Next
-        CntFP.cntsubFP_Disp((1))
+        CntFP.cntsubFP_Disp(1)
     End Sub
 
     ''' <summary>
@@ -327,7 +327,7 @@ Partial Public Class mFrmH0711HT
             .Fnc日付範囲取得()
             .Fnc年月範囲取得()
             ' Only the month-end date from the range is kept, as item 3's initial From value.
-            gudt項目Data(3).mlngInitFrom = .mintEnd月日付
+            gudt項目Data(C_日付).mlngInitFrom = .mintEnd月日付
         End With
     End Sub
 
@@ -348,24 +348,24 @@ Partial Public Class mFrmH0711HT
 #Region "Fkey押下"
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
         Select Case e
-            Case 1
+            Case C_F終了
                 gFrmプリント範囲.Visible = True
                 Me.Visible = False
-            Case 3
+            Case C_F中止
                 sub店舗設定()
                 ' Store is reset before department; F6 resets only the department.
                 sub部門設定()
-            Case 12
+            Case C_F実行
                 Call sub更新実行処理()
-            Case 6
+            Case C_F部門基本
                 sub部門設定()
-            Case 7
+            Case C_F全棚卸
                 Sub全棚卸_Set()
-            Case 8
+            Case C_F全帳簿
                 Sub全帳簿_Set()
-            Case 9
+            Case C_F全０
                 Sub全０_Set()
-            Case 10
+            Case C_F全対象外
                 Sub全対象外_Set()
         End Select
 

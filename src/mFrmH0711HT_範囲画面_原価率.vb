@@ -20,7 +20,7 @@ Partial Public Class mFrmH0711HT
     Private Sub subXml_to_項目Data()
 
         '②2001/07/03 ADD START
-        gudt項目Data(0).mintHome = C_レポート
+        gudt項目Data(0).mintHome = 14
         '②2001/07/03 ADD E N D
 
         Dim strData() As String
@@ -37,70 +37,70 @@ Partial Public Class mFrmH0711HT
         '=====
         strData = Split(mXml画面定義.Xml店舗, ",")
 
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, C_店舗)
 
         '=====
         'ID    :   02  年月
         '=====
         strData = Split(mXml画面定義.Xml年月, ",")
 
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, C_年月)
 
         '=====
         'ID    :   03  日付
         '=====
         strData = Split(mXml画面定義.Xml日付, ",")
 
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, C_日付)
 
         '=====
         'ID    :   04  大分類
         '=====
         strData = Split(mXml画面定義.Xml大分類, ",")
 
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, C_大分)
 
         '=====
         'ID    :   05  分類
         '=====
         strData = Split(mXml画面定義.Xml分類, ",")
 
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, C_分類)
 
         '=====
         'ID    :   06  部門
         '=====
         strData = Split(mXml画面定義.Xml部門, ",")
 
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, C_部門)
 
         '=====
         'ID    :   07  仕入先
         '=====
         strData = Split(mXml画面定義.Xml仕入先, ",")
 
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, C_仕入先)
 
         '=====
         'ID    :   08  メーカー
         '=====
         strData = Split(mXml画面定義.Xmlメーカー, ",")
 
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, C_メーカー)
 
         '=====
         'ID    :   09  商品
         '=====
         strData = Split(mXml画面定義.Xml商品, ",")
 
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, C_商品)
 
         '=====
         'ID    :   10  得意先
         '=====
         strData = Split(mXml画面定義.Xml得意先, ",")
 
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, C_得意先)
 
         '=====
         'ID    :   11  担当者
@@ -114,14 +114,14 @@ Partial Public Class mFrmH0711HT
         '=====
         strData = Split(mXml画面定義.Xmlクラス, ",")
 
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, C_クラス)
 
         '=====
         'ID    :   13  委託
         '=====
         strData = Split(mXml画面定義.Xml委託, ",")
 
-        Call sub各項目定義変換処理(strData, 13)
+        Call sub各項目定義変換処理(strData, C_委託)
 
         '=====
         'ID    :   14  レポート
@@ -142,56 +142,56 @@ Partial Public Class mFrmH0711HT
         '=====
         strData = Split(mXml画面定義.Xmlチェック1, ",")
 
-        Call subチェックボックス定義変換処理(strData, 1)
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
 
         '=====
         'チェックボックス2      2001/02/08 ADD START
         '=====
         strData = Split(mXml画面定義.Xmlチェック2, ",")
 
-        Call subチェックボックス定義変換処理(strData, 2)
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
 
         '=====
         'ラジオボックス1      2001/02/08 ADD START
         '=====
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
 
-        Call subラジオボックス定義変換処理(strData, 1)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
 
         '=====
         'ラジオボックス2      2001/02/08 ADD START
         '=====
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
 
-        Call subラジオボックス定義変換処理(strData, 2)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
 
         '=====
         '帳票ヘッダー項目A     2001/02/10 ADD START
         '=====
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
 
-        Call sub帳票ヘッダー項目定義変換処理(strData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
         '=====
         '帳票ヘッダー項目B     2001/02/10 ADD START
         '=====
         strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
 
-        Call sub帳票ヘッダー項目定義変換処理(strData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
         '=====
         '帳票ヘッダー項目C     2001/02/10 ADD START
         '=====
         strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
 
-        Call sub帳票ヘッダー項目定義変換処理(strData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
         '=====
         '帳票ヘッダー項目D     2001/06/08 ADD START
         '=====
         strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
 
-        Call sub帳票ヘッダー項目定義変換処理(strData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
 
         '=====================
         'プリンター    2001/06/08 ADD
@@ -254,8 +254,7 @@ Partial Public Class mFrmH0711HT
                                                 ByVal intI As Integer)
 
         ' Needs at least 31 fields, because index 0 is not read and 1 to 30 are. Fewer fields
-        ' throw IndexOutOfRangeException. C_担当者, C_レポート, C_レジ and C_F設定 serve here only as indices
-        ' 11, 14, 15 and 17. Changing one of them also changes which field is read.
+        ' throw IndexOutOfRangeException.
         With gudt帳票ヘッダー項目Data(intI)
 
             .mstrHeaderNm1 = strData(1)
@@ -268,15 +267,15 @@ Partial Public Class mFrmH0711HT
             .mstrHeaderNm8 = strData(8)
             .mstrHeaderNm9 = strData(9)
             .mstrHeaderNm10 = strData(10)
-            .mstrHeaderNm11 = strData(C_担当者)
+            .mstrHeaderNm11 = strData(11)
             .mstrHeaderNm12 = strData(12)
             .mstrHeaderNm13 = strData(13)
 
-            .mstrHeaderNm14 = strData(C_レポート)
-            .mstrHeaderNm15 = strData(C_レジ)
+            .mstrHeaderNm14 = strData(14)
+            .mstrHeaderNm15 = strData(15)
 
             .mstrHeaderNm16 = strData(16)
-            .mstrHeaderNm17 = strData(C_F設定)
+            .mstrHeaderNm17 = strData(17)
             .mstrHeaderNm18 = strData(18)
             .mstrHeaderNm19 = strData(19)
             .mstrHeaderNm20 = strData(20)
@@ -316,14 +315,14 @@ Partial Public Class mFrmH0711HT
             .mintchkNm1_Y = strData(9)
             .mstrchkNm1 = strData(10)
 
-            .mblnchkNm2Flag = strData(C_担当者)
+            .mblnchkNm2Flag = strData(11)
             .mintchkNm2_X = strData(12)
             .mintchkNm2_Y = strData(13)
-            .mstrchkNm2 = strData(C_レポート)
+            .mstrchkNm2 = strData(14)
 
-            .mblnchkNm3Flag = strData(C_レジ)
+            .mblnchkNm3Flag = strData(15)
             .mintchkNm3_X = strData(16)
-            .mintchkNm3_Y = strData(C_F設定)
+            .mintchkNm3_Y = strData(17)
             .mstrchkNm3 = strData(18)
 
             .mblnchkNm4Flag = strData(19)
@@ -344,10 +343,10 @@ Partial Public Class mFrmH0711HT
             If CInt(strData(7)) = 2 Then
                 .mblnchkNm1_Chk = True
             End If
-            If CInt(strData(C_担当者)) = 2 Then
+            If CInt(strData(11)) = 2 Then
                 .mblnchkNm2_Chk = True
             End If
-            If CInt(strData(C_レジ)) = 2 Then
+            If CInt(strData(15)) = 2 Then
                 .mblnchkNm3_Chk = True
             End If
             If CInt(strData(19)) = 2 Then
@@ -382,14 +381,14 @@ Partial Public Class mFrmH0711HT
             .mintchkNm1_Y = strData(9)
             .mstrchkNm1 = strData(10)
 
-            .mblnchkNm2Flag = strData(C_担当者)
+            .mblnchkNm2Flag = strData(11)
             .mintchkNm2_X = strData(12)
             .mintchkNm2_Y = strData(13)
-            .mstrchkNm2 = strData(C_レポート)
+            .mstrchkNm2 = strData(14)
 
-            .mblnchkNm3Flag = strData(C_レジ)
+            .mblnchkNm3Flag = strData(15)
             .mintchkNm3_X = strData(16)
-            .mintchkNm3_Y = strData(C_F設定)
+            .mintchkNm3_Y = strData(17)
             .mstrchkNm3 = strData(18)
 
             .mblnchkNm4Flag = strData(19)
@@ -409,9 +408,9 @@ Partial Public Class mFrmH0711HT
 
             If CInt(strData(7)) = 2 Then
                 .mblnchkNm1_Chk = True
-            ElseIf CInt(strData(C_担当者)) = 2 Then
+            ElseIf CInt(strData(11)) = 2 Then
                 .mblnchkNm2_Chk = True
-            ElseIf CInt(strData(C_レジ)) = 2 Then
+            ElseIf CInt(strData(15)) = 2 Then
                 .mblnchkNm3_Chk = True
             ElseIf CInt(strData(19)) = 2 Then
                 .mblnchkNm4_Chk = True
@@ -430,8 +429,7 @@ Partial Public Class mFrmH0711HT
                                         ByVal intI As Integer)
 
         ' Needs at least 19 fields; index 0 is not read. Several fields go through implicit
-        ' numeric conversion, so a blank or non-numeric value throws. The same constants are used
-        ' as indices 11, 14, 15 and 17 here too.
+        ' numeric conversion, so a blank or non-numeric value throws.
         With gudt項目Data(intI)
 
             '=====
@@ -491,7 +489,7 @@ Partial Public Class mFrmH0711HT
             '=====
             'ID    :   10  入力制限（特定文字列）
             '=====
-            .mstrNoteContents = strData(C_担当者)
+            .mstrNoteContents = strData(11)
 
             '=====
             'ID    :   11  FROM-TO補完タイプ
@@ -513,7 +511,7 @@ Partial Public Class mFrmH0711HT
             'ここで設定した値が、初期表示時にTO項目に
             'セットされます。
             '--------------------------
-            .mlngInitTo = strData(C_レポート)
+            .mlngInitTo = strData(14)
             '③-----
 
             '④-----
@@ -522,7 +520,7 @@ Partial Public Class mFrmH0711HT
             'ＮＮＳテキストについての入力可能バイト数を
             'サイズでなくバイト数で制限するための設定です
             '--------------------------
-            .mintNnsMaxByte = strData(C_レジ)
+            .mintNnsMaxByte = strData(15)
             '④-----
 
 
@@ -530,7 +528,7 @@ Partial Public Class mFrmH0711HT
             '1110 START -->
             .mintCopyFlag = strData(16)
 
-            .mstrMemo1 = strData(C_F設定) '1110 <--END
+            .mstrMemo1 = strData(17) '1110 <--END
 
             '1110 START -->
             .mstrMemo2 = strData(18)
@@ -960,8 +958,6 @@ Partial Public Class mFrmH0711HT
             '=====================================================
             Select Case e
 
-                ' C_F設定 is both this key code and the message ID pair used in Fnc実行条件チェック.
-                ' Changing it changes both.
                 Case Is = C_F設定
                     Dim frm設定 = New FrmH0711HT_設定
                     frm設定.ShowDialog()
@@ -971,18 +967,18 @@ Partial Public Class mFrmH0711HT
 
                 ' The staff code is copied back before either form closes, because the range
                 ' form's value is gone once it closes.
-                Case Is = 1
+                Case Is = C_F終了
                     glngIni担当者 = .glngIni担当者
                     .Close()
                     Me.Close()
 
 
-                Case Is = 3
+                Case Is = C_F中止
                     sub初期設定()
 
                 ' Screen values are copied only when the run check passes. On failure both forms
                 ' stay as they are and the error message is shown.
-                Case Is = 12
+                Case Is = C_F実行
                     'GetData
                     If Fnc実行条件チェック() Then
 
@@ -1037,7 +1033,7 @@ Partial Public Class mFrmH0711HT
                 With gobjCommDB
                     ' The message text changes only if the lookup succeeds. Otherwise the message
                     ' cleared at the start of the key handling stays blank.
-                    If .FncGET_MSG(C_F設定, C_F設定) Then
+                    If .FncGET_MSG(17, 17) Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
