@@ -1,8 +1,8 @@
 Imports clsSYOHN
 Imports cntHaedPanel.cntHeadPanel
 Imports cntFkeyPanel.cntFkeyPanel
-Imports cntHaedPanel86
-Imports cntFkeyPanel86
+Imports cntHaedPanel
+Imports cntFkeyPanel
 Imports System.Xml.Serialization
 Imports Oracle.DataAccess.Client
 Imports clsTENPO            '店舗マスタ
@@ -50,8 +50,6 @@ Partial Public Class mFrmH0711HT
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents dgvTenpo As System.Windows.Forms.DataGridView
-    Friend WithEvents WelvolorTextBox1 As NnsTextBox.NnsTextBox
-    Friend WithEvents WelvolorTextBox2 As NnsTextBox.NnsTextBox
     Friend WithEvents dgvBumon As System.Windows.Forms.DataGridView
     Friend WithEvents txtA As NnsTextBox.NnsTextBox
     Friend WithEvents TenpoCD As System.Windows.Forms.DataGridViewTextBoxColumn

@@ -8,8 +8,8 @@ Partial Public Class mFrmH0711HT
     '=========================================
     Private Sub sub結果ログ書出()
         Dim intX As Integer
-        Dim ii As Integer
-        Dim ss As Integer
+        Dim intTENPO As Integer
+        Dim intTANA_DATE As Integer
         Dim intColCount As Integer
         Dim rowData As DataRow
 
@@ -17,17 +17,17 @@ Partial Public Class mFrmH0711HT
 
         ' The yyyy/MM/dd text becomes an 8-digit yyyyMMdd integer. Format with 0000/00/00 restores
         ' the slashes in the log.
-        ss = CInt(Replace(txtDate.Text, "/", ""))
+        intTANA_DATE = CInt(Replace(txtDate.Text, "/", ""))
         For intX = 0 To intColCount - 1
             rowData = gdtbTenpo.Rows(intX)
             If CInt(rowData("TANA_FLAG")) = 1 Then
-                ii = CInt(rowData("TENPOCD"))
+                intTENPO = CInt(rowData("TENPOCD"))
                 ' Writes one log line per store with TANA_FLAG 1, with the store code zero-padded
                 ' to five digits (12 becomes 00012). The staff value must be numeric, or CLng
                 ' throws.
                 gobjCommDB.psbログ出力(gstrPGMID & ",棚卸更新店舗 : " &
-                                       Format(ii, "00000") &
-                                       ",棚卸更新日付 : " & Format(ss, "0000/00/00") &
+                                       Format(intTENPO, "00000") &
+                                       ",棚卸更新日付 : " & Format(intTANA_DATE, "0000/00/00") &
                                        ",担当者 : " & Format(CLng(gFrmプリント範囲.CntHP.mcntHP_NAME(8)), "#0"))
             End If
         Next

@@ -737,40 +737,40 @@ Partial Public Class mFrmH0711HT
         '部門毎集計できるデータをセット
         '=============================
         Dim intBumonCD As Integer
-        Dim lngTENPO__CD As Integer
         Dim intTenpoCD As Integer
-        Dim intBumon__CD As Integer
+        Dim intTenpoIndex As Integer
+        Dim intBumonIndex As Integer
         Dim drwFindKey(1) As Object
         Dim drwWK As DataRow
 
 
         ' Makes one row per store and department, but only for stores with TANA_FLAG 1. The Find
         ' check keeps a second run from adding duplicate pairs.
-        For intTenpoCD = 0 To gdtbTenpo.Rows.Count - 1
-            With gdtbTenpo.Rows(intTenpoCD)
-                lngTENPO__CD = .Item("TENPOCD")
+        For intTenpoIndex = 0 To gdtbTenpo.Rows.Count - 1
+            With gdtbTenpo.Rows(intTenpoIndex)
+                intTenpoCD = .Item("TENPOCD")
                 If CInt(.Item("TANA_FLAG")) = 1 Then          '棚集計する
-                    For intBumon__CD = 0 To gdtbBumon.Rows.Count - 1
-                        With gdtbBumon.Rows(intBumon__CD)
+                    For intBumonIndex = 0 To gdtbBumon.Rows.Count - 1
+                        With gdtbBumon.Rows(intBumonIndex)
                             intBumonCD = .Item("BUMONCD")
 
-                            drwFindKey(0) = lngTENPO__CD
+                            drwFindKey(0) = intTenpoCD
                             drwFindKey(1) = intBumonCD
 
                             drwWK = gdtbSub_Bumon.Rows.Find(drwFindKey)
 
                             If drwWK Is Nothing Then
                                 drwWK = gdtbSub_Bumon.NewRow
-                                drwWK.Item("TENPO") = lngTENPO__CD
+                                drwWK.Item("TENPO") = intTenpoCD
                                 drwWK.Item("BUMON") = intBumonCD
                                 gdtbSub_Bumon.Rows.Add(drwWK)
                             End If
 
                         End With
-                    Next 'intBumon__CD
+                    Next 'intBumonIndex
                 End If 'TANA_FLAG
             End With
-        Next 'intTenpoCD
+        Next 'intTenpoIndex
 
     End Sub
 
