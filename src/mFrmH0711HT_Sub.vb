@@ -586,7 +586,7 @@ Partial Public Class mFrmH0711HT
             If Not .gblnCancel Then
                 ' mdecRec_Cnt is added to without being reset, so it accumulates across runs of
                 ' this function.
-                mdecRec_Cnt += CDec(.gudtOutTable_1.Rows.Count)
+                mdecRec_Cnt += .gudtOutTable_1.Rows.Count
             Else
                 ' Cancelling the dialog returns False before anything is merged into gdtbMain.
                 Return False
@@ -797,7 +797,6 @@ Partial Public Class mFrmH0711HT
         Dim intTanaDate As Integer
         Dim intToTenpo As Integer
         Dim intFromTenpo As Integer
-        Dim blnTargetFlag As Boolean
 
         intTanaDate = CInt(Replace(txtDate.Text, "/", ""))
         intFromTenpo = CInt(txtTenpoFrom.Text)
@@ -814,7 +813,7 @@ Partial Public Class mFrmH0711HT
         '------------------------------------------------------------------
         subdtbTenpo_New()
         gobjTenpo.mintKAISYA = gintIni会社
-        blnTargetFlag = gobjTenpo.Fnc店舗棚卸更新用(gdtbTenpo, intFromTenpo, intToTenpo, intTanaDate)
+        gobjTenpo.Fnc店舗棚卸更新用(gdtbTenpo, intFromTenpo, intToTenpo, intTanaDate)
         intTenpoColCount = gdtbTenpo.Rows.Count
         '------------------------------------------------------------------
         '   店舗一覧のセット

@@ -60,7 +60,6 @@ Partial Public Class mFrmH0711HT
     ''' </summary>
     Private Sub sub部門設定()
         Dim i As Integer
-        Dim myReader As Boolean
         Dim intCount As Integer
         Dim drwselect As DataRow
         Dim intBKUBN As Integer
@@ -70,8 +69,8 @@ Partial Public Class mFrmH0711HT
 
         ' The company code comes from the INI value. Rows are read from gdtbBumon after the call,
         ' so the call has to fill the table created just above.
-        gobjBumon.mintKaisya = CInt(gintIni会社)
-        myReader = gobjBumon.Fnc部門棚卸更新用(gdtbBumon)
+        gobjBumon.mintKaisya = gintIni会社
+        gobjBumon.Fnc部門棚卸更新用(gdtbBumon)
 
         intCount = gdtbBumon.Rows.Count
         ' When nothing comes back the grid is not cleared and no row is selected, so rows from an

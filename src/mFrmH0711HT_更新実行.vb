@@ -15,89 +15,84 @@ Partial Public Class mFrmH0711HT
         ' 処理概要 : 在庫ＴＲ作成処理
         ' 返  値  : True=正常終了,False=異常終了
         '***************************************************
-        Dim strMsg As String
-        Dim blnFlag As Boolean = True
         Dim i As Integer
 
         Dim RecCnt As Integer = gdtbMain.Rows.Count
-        Dim lngDate As Integer
+        Dim intDate As Integer
         Dim lstZaiZ As List(Of clsZAITZ.Zaitz)
         Dim rowMain As DataRow
         Dim tblZaitz As clsZAITZ.Zaitz
-        Dim mobjZAITZ As clsZAITZ.mclsZAITZ = gobjZaitz
 
         '処理日付セット
-        lngDate = Replace(txtDate.Text, "/", "")
+        intDate = Replace(txtDate.Text, "/", "")
         lstZaiZ = New List(Of clsZAITZ.Zaitz)
 
 
         ' The stock record writes are joined to the transaction begun in sub更新実行処理.
-        mobjZAITZ.mtrnOracle = mtrnOracle
+        gobjZaitz.mtrnOracle = mtrnOracle
 
 
         For i = 0 To RecCnt - 1
             rowMain = gdtbMain.Rows(i)
 
-            Call mobjZAITZ.sub在庫ＴＲ_clear()
+            Call gobjZaitz.sub在庫ＴＲ_clear()
 
-            mobjZAITZ.mintZKAISYA = gintIni会社
-            mobjZAITZ.mintZSDATE = lngDate
-            mobjZAITZ.mintZTENPO = rowMain.Item("TENPO")
-            mobjZAITZ.mintZBUMON = rowMain.Item("BUMON")
-            mobjZAITZ.mlngZJAN = rowMain.Item("JAN")
-            mobjZAITZ.mintZMKUBN = rowMain.Item("MKUBN")
+            gobjZaitz.mintZKAISYA = gintIni会社
+            gobjZaitz.mintZSDATE = intDate
+            gobjZaitz.mintZTENPO = rowMain.Item("TENPO")
+            gobjZaitz.mintZBUMON = rowMain.Item("BUMON")
+            gobjZaitz.mlngZJAN = rowMain.Item("JAN")
+            gobjZaitz.mintZMKUBN = rowMain.Item("MKUBN")
 
             ' Fnc棚卸判定設定 fills the TA fields on gobjZaitz, and they are copied into tblZaitz below.
             ' It has to run after sub在庫ＴＲ_clear on each row, or the clear would wipe them. Flag 4
             ' drops the row from the stock records altogether.
-            If Fnc棚卸判定設定(rowMain, mobjZAITZ.mintZBUMON) = 4 Then
+            If Fnc棚卸判定設定(rowMain, gobjZaitz.mintZBUMON) = 4 Then
                 GoTo Jump_Next
             End If
 
-            mobjZAITZ.mdecZTYKosu = rowMain.Item("TYKOSU")
-            mobjZAITZ.mdecZTYDkei = Int(rowMain.Item("TYDKEI"))
-            mobjZAITZ.mdecZTYDkeis = Int(rowMain.Item("TYDKEIS"))
-            mobjZAITZ.mdecZTYUkei = Int(rowMain.Item("TYUKEI"))
-            mobjZAITZ.mdecZTYUkeis = Int(rowMain.Item("TYUKEIS"))
+            gobjZaitz.mdecZTYKosu = rowMain.Item("TYKOSU")
+            gobjZaitz.mdecZTYDkei = Int(rowMain.Item("TYDKEI"))
+            gobjZaitz.mdecZTYDkeis = Int(rowMain.Item("TYDKEIS"))
+            gobjZaitz.mdecZTYUkei = Int(rowMain.Item("TYUKEI"))
+            gobjZaitz.mdecZTYUkeis = Int(rowMain.Item("TYUKEIS"))
 
-            mobjZAITZ.mstrHINBAN = rowMain.Item("HINBAN")
-            mobjZAITZ.mintCOLONO = rowMain.Item("COLONO")
-            mobjZAITZ.mintSIZENO = rowMain.Item("SIZENO")
-            mobjZAITZ.mintKISETU = rowMain.Item("KISETU")
-            mobjZAITZ.mstrCOLOR = rowMain.Item("COLOR")
-            mobjZAITZ.mstrSSIZE = rowMain.Item("SSIZE")
+            gobjZaitz.mstrHINBAN = rowMain.Item("HINBAN")
+            gobjZaitz.mintCOLONO = rowMain.Item("COLONO")
+            gobjZaitz.mintSIZENO = rowMain.Item("SIZENO")
+            gobjZaitz.mintKISETU = rowMain.Item("KISETU")
+            gobjZaitz.mstrCOLOR = rowMain.Item("COLOR")
+            gobjZaitz.mstrSSIZE = rowMain.Item("SSIZE")
             '端末設定
-            mobjZAITZ.mintTTNMTNO = gintIni端末
-            mobjZAITZ.mstrTPGMID = gstrPGMID
+            gobjZaitz.mintTTNMTNO = gintIni端末
+            gobjZaitz.mstrTPGMID = gstrPGMID
 
             '
             tblZaitz = New clsZAITZ.Zaitz
-            tblZaitz.mintZKAISYA = mobjZAITZ.mintZKAISYA
-            tblZaitz.mintZSDATE = mobjZAITZ.mintZSDATE
-            tblZaitz.mintZTENPO = mobjZAITZ.mintZTENPO
-            tblZaitz.mintZBUMON = mobjZAITZ.mintZBUMON
-            tblZaitz.mlngZJAN = mobjZAITZ.mlngZJAN
-            tblZaitz.mintZMKUBN = mobjZAITZ.mintZMKUBN
+            tblZaitz.mintZKAISYA = gobjZaitz.mintZKAISYA
+            tblZaitz.mintZSDATE = gobjZaitz.mintZSDATE
+            tblZaitz.mintZTENPO = gobjZaitz.mintZTENPO
+            tblZaitz.mintZBUMON = gobjZaitz.mintZBUMON
+            tblZaitz.mlngZJAN = gobjZaitz.mlngZJAN
+            tblZaitz.mintZMKUBN = gobjZaitz.mintZMKUBN
 
-            tblZaitz.mdecZTAKosu = mobjZAITZ.mdecZTAKosu
-            tblZaitz.mdecZTADkei = mobjZAITZ.mdecZTADkei
-            tblZaitz.mdecZTADkeis = mobjZAITZ.mdecZTADkeis
-            tblZaitz.mdecZTAUkei = mobjZAITZ.mdecZTAUkei
-            tblZaitz.mdecZTAUkeis = mobjZAITZ.mdecZTAUkeis
+            tblZaitz.mdecZTAKosu = gobjZaitz.mdecZTAKosu
+            tblZaitz.mdecZTADkei = gobjZaitz.mdecZTADkei
+            tblZaitz.mdecZTADkeis = gobjZaitz.mdecZTADkeis
+            tblZaitz.mdecZTAUkei = gobjZaitz.mdecZTAUkei
+            tblZaitz.mdecZTAUkeis = gobjZaitz.mdecZTAUkeis
 
-            tblZaitz.mdecZTYKosu = mobjZAITZ.mdecZTYKosu
-            tblZaitz.mdecZTYDkei = mobjZAITZ.mdecZTYDkei
-            tblZaitz.mdecZTYDkeis = mobjZAITZ.mdecZTYDkeis
-            tblZaitz.mdecZTYUkei = mobjZAITZ.mdecZTYUkei
-            tblZaitz.mdecZTYUkeis = mobjZAITZ.mdecZTYUkeis
+            tblZaitz.mdecZTYKosu = gobjZaitz.mdecZTYKosu
+            tblZaitz.mdecZTYDkei = gobjZaitz.mdecZTYDkei
+            tblZaitz.mdecZTYDkeis = gobjZaitz.mdecZTYDkeis
+            tblZaitz.mdecZTYUkei = gobjZaitz.mdecZTYUkei
+            tblZaitz.mdecZTYUkeis = gobjZaitz.mdecZTYUkeis
 
             lstZaiZ.Add(tblZaitz)
 
             '
 Jump_Next:
         Next
-        ' Only the local reference is cleared. The final write goes through gobjZaitz.
-        mobjZAITZ = Nothing
         ' If every row is skipped by flag 4, an empty list is passed.
         Return gobjZaitz.Fnc在庫ＴＲ_Data_SetFromSyohn(lstZaiZ, gintIni端末, gstrPGMID)
 
@@ -108,13 +103,10 @@ Jump_Next:
     ''' count, and 3 sets the count to zero.
     ''' </summary>
     Private Function Fnc棚卸判定設定(mRow As DataRow, intBumon As Integer) As Integer
-        Dim mintRtn As Integer = 0
         Dim intFlag As Integer
 
         '部門マスター
         Dim rowBumon As DataRow
-
-        Dim objZAITZ As clsZAITZ.mclsZAITZ = gobjZaitz
 
         Dim Key(0) As Object
         Key(0) = intBumon
@@ -130,31 +122,30 @@ Jump_Next:
             Select Case intFlag
                 Case 1
                     ' ロジ有り時のロジ数をセット
-                    objZAITZ.mdecZTAKosu = mRow.Item("TAKOSU")
+                    gobjZaitz.mdecZTAKosu = mRow.Item("TAKOSU")
                     ' Int rounds down toward minus infinity, not toward zero. For example, -12.5
                     ' becomes -13. Quantities are not passed through Int.
-                    objZAITZ.mdecZTADkei = Int(mRow.Item("TADKEI"))
-                    objZAITZ.mdecZTADkeis = Int(mRow.Item("TADKEIS"))
-                    objZAITZ.mdecZTAUkei = Int(mRow.Item("TAUKEI"))
-                    objZAITZ.mdecZTAUkeis = Int(mRow.Item("TAUKEIS"))
+                    gobjZaitz.mdecZTADkei = Int(mRow.Item("TADKEI"))
+                    gobjZaitz.mdecZTADkeis = Int(mRow.Item("TADKEIS"))
+                    gobjZaitz.mdecZTAUkei = Int(mRow.Item("TAUKEI"))
+                    gobjZaitz.mdecZTAUkeis = Int(mRow.Item("TAUKEIS"))
                 Case 2
                     ' ロジ無し時の帳簿在庫をセット
-                    objZAITZ.mdecZTAKosu = mRow.Item("TYKOSU")
-                    objZAITZ.mdecZTADkei = Int(mRow.Item("TYDKEI"))
-                    objZAITZ.mdecZTADkeis = Int(mRow.Item("TYDKEIS"))
-                    objZAITZ.mdecZTAUkei = Int(mRow.Item("TYUKEI"))
-                    objZAITZ.mdecZTAUkeis = Int(mRow.Item("TYUKEIS"))
+                    gobjZaitz.mdecZTAKosu = mRow.Item("TYKOSU")
+                    gobjZaitz.mdecZTADkei = Int(mRow.Item("TYDKEI"))
+                    gobjZaitz.mdecZTADkeis = Int(mRow.Item("TYDKEIS"))
+                    gobjZaitz.mdecZTAUkei = Int(mRow.Item("TYUKEI"))
+                    gobjZaitz.mdecZTAUkeis = Int(mRow.Item("TYUKEIS"))
                 Case 3
-                    objZAITZ.mdecZTAKosu = 0
-                    objZAITZ.mdecZTADkei = 0
-                    objZAITZ.mdecZTADkeis = 0
-                    objZAITZ.mdecZTAUkei = 0
-                    objZAITZ.mdecZTAUkeis = 0
+                    gobjZaitz.mdecZTAKosu = 0
+                    gobjZaitz.mdecZTADkei = 0
+                    gobjZaitz.mdecZTADkeis = 0
+                    gobjZaitz.mdecZTAUkei = 0
+                    gobjZaitz.mdecZTAUkeis = 0
 
             End Select
         End If
 
-        objZAITZ = Nothing
         '
         Return intFlag
 
@@ -184,9 +175,6 @@ Jump_Next:
 
         Dim mView As DataView
         Dim mRowView As DataRowView
-        '
-        Dim mintRec As Integer
-        Dim i As Integer
         '処理日付セット
         mintDate = Replace(txtDate.Text, "/", "")
 
@@ -272,25 +260,19 @@ Jump_End:
     ''' Adds each purchase output row into gdtbMain by key, creating rows as needed.
     ''' </summary>
     Private Sub sub仕入Data_To_dtbMain()
-        Dim mdlg As Frm集計明細.mFrm集計明細
         Dim rowDataOut As DataRow
         'Recordカウント
         Dim mintRecCnt As Integer
         Dim i As Integer
         'キー
-        Dim mintTenpo As Integer
-        Dim mintBumon As Integer
-        Dim mlngJan As Long
-        Dim mintMkubn As Integer
         Dim mObjKey(3) As Object
         'データセット
         Dim rowMain As DataRow
 
-        mdlg = gFrm集計明細
-        mintRecCnt = mdlg.gudtOutTable_1.Rows.Count
+        mintRecCnt = gFrm集計明細.gudtOutTable_1.Rows.Count
 
         For i = 0 To mintRecCnt - 1
-            rowDataOut = mdlg.gudtOutTable_1.Rows(i)
+            rowDataOut = gFrm集計明細.gudtOutTable_1.Rows(i)
 
             gintTenpo = rowDataOut.Item("GTENPO")
             gintBumon = rowDataOut.Item("GBUMON")
@@ -325,8 +307,6 @@ Jump_Next:
 
             Call subdtbSub_Bumon_Set(gintTenpo, gintBumon, gdecUKEI, gdecDKEI)
         Next
-        '
-        mdlg = Nothing
 
     End Sub
     ''' <summary>
@@ -379,9 +359,6 @@ Jump_Next:
 
         Dim mView As DataView
         Dim mRowView As DataRowView
-        '
-        Dim mintRec As Integer
-        Dim i As Integer
         '処理日付セット
         mintDate = Replace(txtDate.Text, "/", "")
 
@@ -460,25 +437,19 @@ Jump_End:
     ''' Subtracts each sales output row from gdtbMain by key.
     ''' </summary>
     Private Sub sub売上Data_To_dtbMain()
-        Dim mdlg As Frm集計明細.mFrm集計明細
         Dim rowDataOut As DataRow
         'Recordカウント
         Dim mintRecCnt As Integer
         Dim i As Integer
         'キー
-        Dim mintTenpo As Integer
-        Dim mintBumon As Integer
-        Dim mlngJan As Long
-        Dim mintMkubn As Integer
         Dim mObjKey(3) As Object
         'データセット
         Dim rowMain As DataRow
 
-        mdlg = gFrm集計明細
-        mintRecCnt = mdlg.gudtOutTable_1.Rows.Count
+        mintRecCnt = gFrm集計明細.gudtOutTable_1.Rows.Count
 
         For i = 0 To mintRecCnt - 1
-            rowDataOut = mdlg.gudtOutTable_1.Rows(i)
+            rowDataOut = gFrm集計明細.gudtOutTable_1.Rows(i)
 
             gintTenpo = rowDataOut.Item("GTENPO")
             gintBumon = rowDataOut.Item("GBUMON")
@@ -510,8 +481,6 @@ Jump_End:
             ' and cost amounts.
             Call subdtbSub_Bumon_Set(gintTenpo, gintBumon, rowDataOut.Item("TOT1_UNEBIK"), 0)
         Next
-        '
-        mdlg = Nothing
 
     End Sub
     Private Sub sub売上Main_UpDate(rowFind As DataRow)
