@@ -43,7 +43,7 @@ Module ModH0711HT_Main
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer           '複数起動を許可する
+    Public gintIni複数起動 As Integer           '複数起動を許可する
     Public gstrIniオラクル As String
     '   csv
     Public gstrIniCSV_READ_PATH As String       'CSVデータフォルダへのパス（読込用）

@@ -265,7 +265,6 @@ Partial Public Class mFrmH0711HT
 
         With gobjTanakan
             .mtrnOracle = mtrnOracle
-            .mtrnOracle = mtrnOracle
             .mintKAISYA = gintIni会社
             .mintTENPO = gintIni店舗
             .mintTNMTNO = gintIni端末

@@ -31,7 +31,7 @@ Partial Public Class mFrmH0711HT
 
     Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
 
-    Private Sub FrmH0711HT_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub mFrmH0711HT_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' Load で閉じたフォームは表示しない
         If IsDisposed Then Exit Sub
         With gFrmプリント範囲
